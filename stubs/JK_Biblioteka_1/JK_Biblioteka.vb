@@ -87,13 +87,10 @@ Public Module JK_Biblioteka
             Exit Sub
         End Try
 
-        If Najnowsza > _Program.Version Then
-            Form_Komunikat_Module.Komunikat _
-                ("Zielone", "ICO_Informacja", "Informacja", "Jest nowa wersja programu: " & Najnowsza.ToString & "||Twoja wersja: " & _Program.Version.ToString, "", "ICO_OK", "", "")
-        Else
-            Form_Komunikat_Module.Komunikat _
-                ("Zielone", "ICO_Informacja", "Informacja", "Masz aktualną wersję programu: " & _Program.Version.ToString, "", "ICO_OK", "", "")
-        End If
+        Dim Tekst As String = If(Najnowsza > _Program.Version, _
+            "Jest nowa wersja programu: " & Najnowsza.ToString & "||Twoja wersja: ", "Masz aktualną wersję programu: ")
+        Form_Komunikat_Module.Komunikat _
+            ("Zielone", "ICO_Informacja", "Informacja", Tekst & _Program.Version.ToString, "", "ICO_OK", "", "")
 
     End Sub
 
