@@ -12,7 +12,7 @@ Public Class Form_IOF
     Private plikXML As Boolean = False
     Private plikXLS As Boolean = False
 
-    Dim excel_app As New Microsoft.Office.Interop.Excel.Application
+    Dim excel_app As Microsoft.Office.Interop.Excel.Application
     Dim sheet As Microsoft.Office.Interop.Excel.Worksheet
 
 
@@ -115,9 +115,10 @@ Public Class Form_IOF
         openFileDialog1.Title = "Otwórz plik XML"
 
 
-        ' Cleared first so that choosing the XLS file cannot enable conversion until this file
-        ' passes the checks below.
+        ' Cleared first so that conversion stays disabled until this file passes the checks
+        ' below.
         plikXML = False
+        ButtonKonwertuj.Enabled = False
 
         LabelXML.Text = "Nie wybrano pliku!"
         TSL_Status2.Text = "Otwieranie pliku XML..."
@@ -130,7 +131,13 @@ Public Class Form_IOF
                 If openFileDialog1.FileName <> "*.xml" Then
                     ' External DTDs and entities are not fetched while the file loads.
                     _dokXML.XmlResolver = Nothing
-                    _dokXML.Load(openFileDialog1.FileName)
+                    Try
+                        _dokXML.Load(openFileDialog1.FileName)
+                    Catch exx As Exception
+                        JK_Biblioteka_1.Form_Komunikat_Module.Komunikat _
+                            ("Czerwone", "ICO_Uwaga", "Uwaga", "Nie można otworzyć pliku:||" & openFileDialog1.FileName, "", "ICO_OK", "", "")
+                        Exit Do
+                    End Try
 
 
                     ' Przerwac is reused here as the result of SprawdzCzyFULL, so it is cleared
@@ -196,6 +203,7 @@ Public Class Form_IOF
         saveFileDialog1.Title = "Zapisz jako XLS"
 
         plikXLS = False
+        ButtonKonwertuj.Enabled = False
 
         LabelXLS.Text = "Nie wybrano pliku!"
 
@@ -268,9 +276,6 @@ Public Class Form_IOF
 
         IlePoz = 0
 
-        excel_app = New Microsoft.Office.Interop.Excel.Application
-
-
         TSL_Status2.Text = "Konwersja pliku..."
         Me.Refresh()
 
@@ -293,6 +298,7 @@ Public Class Form_IOF
         Panel_Glowny.Enabled = False
 
 
+        excel_app = New Microsoft.Office.Interop.Excel.Application
         excel_app.Visible = False
 
         ' The template workbook is saved under Zapisz_Jako when it closes, so the file in the
@@ -307,15 +313,14 @@ Public Class Form_IOF
         ' "Cena Detaliczna".
         sheet.Cells(1, 19) = "Cena " & JK_Rejestry.Rejestr_Odczytaj("Cena").ToString.Trim
 
-        For Each node As Xml.XmlNode In _dokXML.ChildNodes
-            If Przerwac Then Exit For
-            If node.HasChildNodes = True Then
-                SzukajProduktow(node)
-            End If
-        Next
-
-
         Try
+
+            For Each node As Xml.XmlNode In _dokXML.ChildNodes
+                If Przerwac Then Exit For
+                If node.HasChildNodes = True Then
+                    SzukajProduktow(node)
+                End If
+            Next
 
             ' Any earlier file with this name was already deleted in ButtonSaveAsXLS_Click.
             myBook.Close(True, Zapisz_Jako)

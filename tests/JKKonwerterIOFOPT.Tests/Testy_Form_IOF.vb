@@ -166,6 +166,13 @@ Public Class Testy_Form_IOF
         Assert.Equal("ABC_2|[P2] Krótki 2" & vbNewLine & "Kubek 2|szt.|szt.|1|TP|||\Dom\Kuchnia|0|0|23|23|2|2||Opis 2|0|12.50", Arkusz(2))
         Assert.Equal(4, IO.Directory.GetFiles(Folder & "/foto").Length)
         Assert.Equal("foto 2", IO.File.ReadAllText(Folder & "/foto/ICON_" & New Uri(Folder & "/zrodlo/2.jpg").AbsoluteUri.Replace("/", "_").Replace(":", "")))
+
+        ' A photo that can't be downloaded fails the conversion and gives the window back.
+        Dim Zrodlo = IOF(1)
+        IO.File.Delete(Folder & "/zrodlo/1.jpg")
+        Assert.StartsWith("Uwaga: Nie można zapisac pliku", Konwertuj(Zrodlo, Folder & "/blad.xls", OK)(0))
+        Assert.True(Kontrolka("Panel_Glowny").Enabled)
+        Assert.False(IO.File.Exists(Folder & "/blad.xls"))
     End Sub
 
     <Fact>
@@ -211,6 +218,10 @@ Public Class Testy_Form_IOF
         Assert.Equal("Nie wybrano pliku!", Kontrolka("LabelXML").Text)
         Klik("Button_OpenXML", Plik(IOF(1)))
         Assert.Equal(IOF(1), Kontrolka("LabelXML").Text)
+
+        IO.File.WriteAllText(Folder & "/zly.xml", "<offer><products>")
+        Assert.StartsWith("Uwaga: Nie można otworzyć pliku", Klik("Button_OpenXML", Plik(Folder & "/zly.xml"), OK)(1))
+        Assert.Equal("Nie wybrano pliku!", Kontrolka("LabelXML").Text)
     End Sub
 
     <Fact>
