@@ -399,10 +399,10 @@ Public Class Form_IOF
     ''' </summary>
     Private Sub ZapiszProdukt(ByVal inXmlNode As Xml.XmlNode)
 
-        Dim tekst1 As String
-        Dim tekst2 As String
+        Dim nazwa As String
+        Dim opis_dlugi As String
 
-        Dim tekst3 As String
+        Dim opis_krotki As String
 
         ' The count rises before the demo check, so the 11th product sets Przerwac and writes
         ' nothing.
@@ -469,15 +469,14 @@ Public Class Form_IOF
                     Select Case node1.Name.ToString.ToUpper
                         Case "DESCRIPTION"
 
-                            tekst1 = ""
-                            tekst2 = ""
-                            tekst3 = ""
-                            SzukajElementowProduktow(node1, tekst1, tekst2, tekst3)
-                            ' tekst1 is the name, tekst2 the long description and tekst3 the short
-                            ' one. For example, CODE "X1", short "Mały" and name "Kubek" give
-                            ' "[X1] Mały" plus a line break plus "Kubek".
-                            sheet.Cells(1 + IlePoz, 2) = "[" & CODE & "] " & tekst3 & vbNewLine & tekst1
-                            sheet.Cells(1 + IlePoz, 17) = tekst2
+                            nazwa = ""
+                            opis_dlugi = ""
+                            opis_krotki = ""
+                            SzukajElementowProduktow(node1, nazwa, opis_dlugi, opis_krotki)
+                            ' For example, CODE "X1", short "Mały" and name "Kubek" give "[X1] Mały"
+                            ' plus a line break plus "Kubek".
+                            sheet.Cells(1 + IlePoz, 2) = "[" & CODE & "] " & opis_krotki & vbNewLine & nazwa
+                            sheet.Cells(1 + IlePoz, 17) = opis_dlugi
 
                         Case "IMAGES"
 
