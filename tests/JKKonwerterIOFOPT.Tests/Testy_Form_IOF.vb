@@ -132,7 +132,7 @@ Public Class Testy_Form_IOF
         Return Klik("ButtonKonwertuj", Odpowiedzi)
     End Function
 
-    ''' <summary>The saved sheet's rows from the second on, a row a line, its 19 cells joined by "|".</summary>
+    ''' <summary>The saved sheet's rows, the header first, a row a line, its 19 cells joined by "|".</summary>
     Private Function Wiersze(ByVal XLS As String) As String()
         Using Strumien As New IO.FileStream(XLS, IO.FileMode.Open)
             Dim Arkusz = New NPOI.HSSF.UserModel.HSSFWorkbook(Strumien).GetSheetAt(0)
